@@ -213,6 +213,7 @@ Partial Class frmMain
         Me.NotifyIcon1.ContextMenuStrip = Me.ContextMenuStrip1
         Me.NotifyIcon1.Icon = CType(resources.GetObject("NotifyIcon1.Icon"), System.Drawing.Icon)
         Me.NotifyIcon1.Text = "DalleTec Video Downloader"
+        Me.NotifyIcon1.Visible = True
         '
         'ContextMenuStrip1
         '
