@@ -1,0 +1,98 @@
+' Stand-in for the video site (its watch pages and video files) and its thumbnail host, which
+' these machines can't reach. The program reaches it unchanged through the proxy setting:
+'     mono VideoSite.exe FOLDER PORT
+'     http_proxy=http://127.0.0.1:PORT mono PelriTia.exe
+' FOLDER holds one sub-folder per video id with title.txt, one file per format named by its itag
+' (18.mp4, 43.webm, ...) and, where there is one, the thumbnail default.jpg.
+Public Class VideoSite
+    ReadOnly Folder As String
+    ReadOnly Listener As New HttpListener
+
+    Public Sub New(folder As String, port As Integer)
+        Me.Folder = folder
+        ' The program asks for http://youtube.com/... through the proxy, so any host is taken.
+        Listener.Prefixes.Add("http://*:" & port & "/")
+        Listener.Start()
+        Listener.BeginGetContext(AddressOf Answer, Nothing)
+    End Sub
+
+    Shared Sub Main(args As String())
+        Dim site As New VideoSite(args(0), CInt(args(1)))
+        Console.WriteLine("Serving {0} on port {1}", args(0), args(1))
+        Threading.Thread.Sleep(Threading.Timeout.Infinite)
+    End Sub
+
+    ''' <summary>The signature that a video link must carry, worked out from the id and itag.</summary>
+    Public Shared Function Signature(id As String, itag As String) As String
+        Using sha As Security.Cryptography.SHA1 = Security.Cryptography.SHA1.Create()
+            Return BitConverter.ToString(sha.ComputeHash(Encoding.UTF8.GetBytes(id & "/" & itag))).Replace("-", "")
+        End Using
+    End Function
+
+    ''' <summary>The format files of a video, by itag, or none for an unknown id.</summary>
+    Function Formats(id As String) As SortedDictionary(Of String, String)
+        Dim found As New SortedDictionary(Of String, String)
+        Dim dir As String = Path.Combine(Folder, id)
+        If Directory.Exists(dir) Then
+            For Each f As String In Directory.GetFiles(dir)
+                If Integer.TryParse(Path.GetFileNameWithoutExtension(f), Nothing) Then found(Path.GetFileNameWithoutExtension(f)) = f
+            Next
+        End If
+        Return found
+    End Function
+
+    ''' <summary>
+    ''' The watch page: its title, and per format "\u0026url=" with the encoded link, then
+    ''' "\u0026sig=" with its signature, each ending at a backslash.
+    ''' </summary>
+    Function WatchPage(id As String) As String
+        Dim titleFile As String = Path.Combine(Folder, id, "title.txt")
+        Dim page As New StringBuilder("<html><head><title>")
+        page.Append(If(File.Exists(titleFile), File.ReadAllText(titleFile).Trim() & " - ", "")).Append("YouTube</title></head><body><script>var fmt_map = """)
+        For Each itag As String In Formats(id).Keys
+            Dim link As String = "http://youtube.com/videoplayback?id=" & id & "&itag=" & itag
+            page.AppendFormat("itag={0}\u0026url={1}\u0026sig={2}\u0026quality=medium,", itag, Uri.EscapeDataString(link), Signature(id, itag))
+        Next
+        Return page.Append(""";</script></body></html>").ToString()
+    End Function
+
+    Sub Answer(ar As IAsyncResult)
+        Dim context As HttpListenerContext = Listener.EndGetContext(ar)
+        Listener.BeginGetContext(AddressOf Answer, Nothing)
+        Dim query As Specialized.NameValueCollection = context.Request.QueryString
+        Dim parts() As String = context.Request.Url.AbsolutePath.Split("/"c)
+        Try
+            If parts(1) = "watch" Then
+                Send(context.Response, Encoding.UTF8.GetBytes(WatchPage(query("v"))), 0)
+            ElseIf parts(1) = "videoplayback" Then
+                Dim file As String = Nothing
+                If Not Formats(query("id")).TryGetValue(query("itag"), file) Then
+                    context.Response.StatusCode = 404
+                ElseIf query("signature") <> Signature(query("id"), query("itag")) Then
+                    context.Response.StatusCode = 403
+                Else
+                    ' Paced at about 160 KB a second, so that progress and cancelling can be seen.
+                    Send(context.Response, IO.File.ReadAllBytes(file), 50)
+                End If
+            ElseIf parts(1) = "vi" AndAlso parts.Length = 4 AndAlso parts(3) = "default.jpg" AndAlso File.Exists(Path.Combine(Folder, parts(2), "default.jpg")) Then
+                Send(context.Response, File.ReadAllBytes(Path.Combine(Folder, parts(2), "default.jpg")), 0)
+            Else
+                context.Response.StatusCode = 404
+            End If
+            context.Response.Close()
+        Catch ex As Exception
+            ' The program cancelled or closed the download.
+            context.Response.Abort()
+        End Try
+    End Sub
+
+    ''' <summary>Sends the bytes with their length, in 8 KB pieces that wait pause ms each.</summary>
+    Sub Send(response As HttpListenerResponse, data() As Byte, pause As Integer)
+        response.ContentLength64 = data.Length
+        For offset As Integer = 0 To data.Length - 1 Step 8192
+            response.OutputStream.Write(data, offset, Math.Min(8192, data.Length - offset))
+            response.OutputStream.Flush()
+            Threading.Thread.Sleep(pause)
+        Next
+    End Sub
+End Class
