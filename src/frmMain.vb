@@ -293,4 +293,10 @@ Public Class frmMain
     Private Sub CloseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseToolStripMenuItem.Click
         Me.Close()
     End Sub
+
+    Private Sub frmMain_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        ' Mono ends the program without disposing the main window, and a tray icon still shown
+        ' then hangs or fails in its finalizer, so the icon is removed here.
+        NotifyIcon1.Dispose()
+    End Sub
 End Class
