@@ -8,6 +8,7 @@ Module Helpers
     Dim Site As VideoSite.VideoSite
     ReadOnly Work As New Concurrent.BlockingCollection(Of Action)
     Dim UiThread As Thread
+    ReadOnly DownloadDir As FieldInfo = GetType(frmMain).GetField("DownloadDir", BindingFlags.Instance Or BindingFlags.NonPublic)
 
     ''' <summary>
     ''' Runs the body on the one thread that holds every window of the tests (Mono marshals to the
@@ -45,14 +46,14 @@ Module Helpers
     Function MainWindow() As frmMain
         Dim window As frmMain = Global.PelriTia.My.MyProject.Forms.frmMain
         Dim dir As String = Path.Combine(Path.GetTempPath(), "PelriTia-" & Guid.NewGuid().ToString("N")) & "/"
-        GetType(frmMain).GetField("DownloadDir", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(window, dir)
+        DownloadDir.SetValue(window, dir)
         window.Show()
         Return window
     End Function
 
     ''' <summary>The folder that the window downloads into.</summary>
     Function DownloadFolder(window As frmMain) As String
-        Return GetType(frmMain).GetField("DownloadDir", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(window)
+        Return DownloadDir.GetValue(window)
     End Function
 
     ''' <summary>Calls an event handler of the program, as a click or hover on its control does.</summary>

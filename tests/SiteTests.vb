@@ -2,10 +2,15 @@
 Public Class SiteTests
     Const Link As String = "https://www.youtube.com/watch?v=aBcDeFgHiJ1"
 
+    ''' <summary>Analyses the link, as "2). Analyse the URL" does.</summary>
+    Sub Analyse(window As frmMain, url As String)
+        window.txtURL.Text = url
+        window.btnGenerateLinks.PerformClick()
+    End Sub
+
     ''' <summary>Analyses the link and downloads its first format, as the two buttons do.</summary>
     Function StartDownload(window As frmMain, Optional signatureSuffix As String = "") As Downloader
-        window.txtURL.Text = Link
-        window.btnGenerateLinks.PerformClick()
+        Analyse(window, Link)
         window.videoInfo.Items(0).Selected = True
         window.videoInfo.Items(0).SubItems(1).Text &= signatureSuffix
         window.btnDownloadSelected.PerformClick()
@@ -17,13 +22,11 @@ Public Class SiteTests
         SiteFolder()
         OnUiThread(Sub()
                        Dim window As frmMain = MainWindow()
-                       window.txtURL.Text = Link
-                       window.btnGenerateLinks.PerformClick()
+                       Analyse(window, Link)
                        Dim rows = window.videoInfo.Items.Cast(Of ListViewItem)().Select(Function(r) String.Join("|", r.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text)))
                        Assert.Equal({"MP4 360p H.264 Baseline 0.5 AAC 96k|http://youtube.com/videoplayback?id=aBcDeFgHiJ1&itag=18&signature=" & VideoSite.VideoSite.Signature("aBcDeFgHiJ1", "18") & "|Sample clip one.MP4|aBcDeFgHiJ1",
                                      "WebM 360p VP8 0.5 Vorbis 128k|http://youtube.com/videoplayback?id=aBcDeFgHiJ1&itag=43&signature=" & VideoSite.VideoSite.Signature("aBcDeFgHiJ1", "43") & "|Sample clip one.WebM|aBcDeFgHiJ1"}, rows)
-                       window.txtURL.Text = "youtu.be/NoSuchVideo"
-                       window.btnGenerateLinks.PerformClick()
+                       Analyse(window, "youtu.be/NoSuchVideo")
                        Assert.Empty(window.videoInfo.Items)
                    End Sub)
     End Sub

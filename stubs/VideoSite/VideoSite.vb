@@ -35,7 +35,8 @@ Public Class VideoSite
         Dim dir As String = Path.Combine(Folder, id)
         If Directory.Exists(dir) Then
             For Each f As String In Directory.GetFiles(dir)
-                If Integer.TryParse(Path.GetFileNameWithoutExtension(f), Nothing) Then found(Path.GetFileNameWithoutExtension(f)) = f
+                Dim itag As String = Path.GetFileNameWithoutExtension(f)
+                If Integer.TryParse(itag, Nothing) Then found(itag) = f
             Next
         End If
         Return found
@@ -61,6 +62,8 @@ Public Class VideoSite
         Listener.BeginGetContext(AddressOf Answer, Nothing)
         Dim query As Specialized.NameValueCollection = context.Request.QueryString
         Dim parts() As String = context.Request.Url.AbsolutePath.Split("/"c)
+        ' /vi/ID/default.jpg
+        Dim thumbnail As String = If(parts.Length = 4 AndAlso parts(1) = "vi" AndAlso parts(3) = "default.jpg", Path.Combine(Folder, parts(2), "default.jpg"), "")
         Try
             If parts(1) = "watch" Then
                 Send(context.Response, Encoding.UTF8.GetBytes(WatchPage(query("v"))), 0)
@@ -74,8 +77,8 @@ Public Class VideoSite
                     ' Paced at about 160 KB a second, so that progress and cancelling can be seen.
                     Send(context.Response, IO.File.ReadAllBytes(file), 50)
                 End If
-            ElseIf parts(1) = "vi" AndAlso parts.Length = 4 AndAlso parts(3) = "default.jpg" AndAlso File.Exists(Path.Combine(Folder, parts(2), "default.jpg")) Then
-                Send(context.Response, File.ReadAllBytes(Path.Combine(Folder, parts(2), "default.jpg")), 0)
+            ElseIf File.Exists(thumbnail) Then
+                Send(context.Response, File.ReadAllBytes(thumbnail), 0)
             Else
                 context.Response.StatusCode = 404
             End If
