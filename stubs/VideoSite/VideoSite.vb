@@ -2,18 +2,94 @@
 ' these machines can't reach. The program reaches it unchanged through the proxy setting:
 '     mono VideoSite.exe FOLDER PORT
 '     http_proxy=http://127.0.0.1:PORT mono PelriTia.exe
+' A secure link arrives as "CONNECT youtube.com:443"; the stand-in answers it with its own
+' certificate (site.crt beside VideoSite.exe, made with openssl on the first start), which the
+' program accepts once it is trusted: cert-sync --user site.crt
 ' FOLDER holds one sub-folder per video id with title.txt, one file per format named by its itag
 ' (18.mp4, 43.webm, ...) and, where there is one, the thumbnail default.jpg.
 Public Class VideoSite
     ReadOnly Folder As String
     ReadOnly Listener As New HttpListener
+    ReadOnly Front As Sockets.TcpListener
+    ReadOnly ListenerPort As Integer
+    Public ReadOnly Certificate As X509Certificate2 = MakeCertificate()
 
     Public Sub New(folder As String, port As Integer)
         Me.Folder = folder
+        ' The listener answers on a free port of its own; Relay hands it each connection to PORT.
+        Dim probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        probe.Start()
+        ListenerPort = CType(probe.LocalEndpoint, IPEndPoint).Port
+        probe.Stop()
         ' The program asks for http://youtube.com/... through the proxy, so any host is taken.
-        Listener.Prefixes.Add("http://*:" & port & "/")
+        Listener.Prefixes.Add("http://*:" & ListenerPort & "/")
         Listener.Start()
         Listener.BeginGetContext(AddressOf Answer, Nothing)
+        Front = New Sockets.TcpListener(IPAddress.Any, port)
+        Front.Start()
+        Front.BeginAcceptTcpClient(AddressOf Relay, Nothing)
+    End Sub
+
+    ''' <summary>The certificate for youtube.com, made once with openssl beside this program.</summary>
+    Shared Function MakeCertificate() As X509Certificate2
+        Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
+        If Not File.Exists(Path.Combine(dir, "site.pfx")) Then
+            OpenSsl(dir, "req -x509 -newkey rsa:2048 -nodes -days 3650 -subj /CN=youtube.com -addext subjectAltName=DNS:youtube.com,DNS:*.youtube.com -keyout site.key -out site.crt")
+            ' Algorithms that Mono can read.
+            OpenSsl(dir, "pkcs12 -export -in site.crt -inkey site.key -out site.pfx -passout pass: -certpbe PBE-SHA1-3DES -keypbe PBE-SHA1-3DES -macalg sha1")
+        End If
+        Return New X509Certificate2(Path.Combine(dir, "site.pfx"), "")
+    End Function
+
+    Shared Sub OpenSsl(dir As String, arguments As String)
+        Using run As Process = Process.Start(New ProcessStartInfo("openssl", arguments) With {.WorkingDirectory = dir, .UseShellExecute = False, .RedirectStandardError = True})
+            run.StandardError.ReadToEnd()
+            run.WaitForExit()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Passes one connection of the program to the listener and its answers back. A CONNECT,
+    ''' which a secure link sends to the proxy, is answered and its tunnel decrypted first.
+    ''' </summary>
+    Sub Relay(ar As IAsyncResult)
+        Dim accepted As Sockets.TcpClient = Front.EndAcceptTcpClient(ar)
+        Front.BeginAcceptTcpClient(AddressOf Relay, Nothing)
+        Dim worker As New Threading.Thread(
+            Sub()
+                Using client As Sockets.TcpClient = accepted, inner As New Sockets.TcpClient("127.0.0.1", ListenerPort)
+                    Try
+                        Dim outside As Stream = client.GetStream(), head As New MemoryStream
+                        Do Until Encoding.ASCII.GetString(head.ToArray()).EndsWith(vbCrLf & vbCrLf)
+                            Dim one As Integer = outside.ReadByte()
+                            If one < 0 Then Return
+                            head.WriteByte(CByte(one))
+                        Loop
+                        If Encoding.ASCII.GetString(head.ToArray()).StartsWith("CONNECT ") Then
+                            Dim established() As Byte = Encoding.ASCII.GetBytes("HTTP/1.1 200 Connection established" & vbCrLf & vbCrLf)
+                            outside.Write(established, 0, established.Length)
+                            Dim tls As New Security.SslStream(outside)
+                            tls.AuthenticateAsServer(Certificate)
+                            outside = tls
+                            head.SetLength(0)
+                        End If
+                        head.WriteTo(inner.GetStream())
+                        Dim back As New Threading.Thread(
+                            Sub()
+                                Try
+                                    inner.GetStream().CopyTo(outside)
+                                Catch ex As Exception
+                                End Try
+                                client.Close()
+                            End Sub) With {.IsBackground = True}
+                        back.Start()
+                        outside.CopyTo(inner.GetStream())
+                    Catch ex As Exception
+                        ' The program or the listener closed the connection.
+                    End Try
+                End Using
+            End Sub) With {.IsBackground = True}
+        worker.Start()
     End Sub
 
     Shared Sub Main(args As String())
