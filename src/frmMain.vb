@@ -150,8 +150,6 @@ Public Class frmMain
             Dim url As String = videoURL
             If url.StartsWith("https://") Then
 
-                url = "http://" & url.Substring(8)
-
             ElseIf url.StartsWith("http://") Then
 
             Else
@@ -161,11 +159,11 @@ Public Class frmMain
             End If
             url = url.Replace("youtu.be/", "youtube.com/watch?v=")
             url = url.Replace("www.youtube.com", "youtube.com")
-            If url.StartsWith("http://youtube.com/v/") Then
+            If url.StartsWith("http://youtube.com/v/") OrElse url.StartsWith("https://youtube.com/v/") Then
 
                 url = url.Replace("youtube.com/v/", "youtube.com/watch?v=")
 
-            ElseIf url.StartsWith("http://youtube.com/watch#") Then
+            ElseIf url.StartsWith("http://youtube.com/watch#") OrElse url.StartsWith("https://youtube.com/watch#") Then
 
                 url = url.Replace("youtube.com/watch#", "youtube.com/watch?")
 

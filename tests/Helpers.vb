@@ -8,6 +8,8 @@ Module Helpers
     Dim Site As VideoSite.VideoSite
     ReadOnly Work As New Concurrent.BlockingCollection(Of Action)
     Dim UiThread As Thread
+    ''' <summary>The links whose connection to the stand-in was secured.</summary>
+    Friend ReadOnly SecureRequests As New Concurrent.ConcurrentQueue(Of Uri)
     ReadOnly DownloadDir As FieldInfo = GetType(frmMain).GetField("DownloadDir", BindingFlags.Instance Or BindingFlags.NonPublic)
 
     ''' <summary>
@@ -81,6 +83,12 @@ Module Helpers
             probe.Stop()
             Site = New VideoSite.VideoSite(folder, port)
             Net.WebRequest.DefaultWebProxy = New Net.WebProxy("localhost", port)
+            ' Trusts the stand-in's certificate alone, as a user does with cert-sync.
+            Net.ServicePointManager.ServerCertificateValidationCallback =
+                Function(sender, certificate, chain, errors)
+                    SecureRequests.Enqueue(CType(sender, Net.HttpWebRequest).RequestUri)
+                    Return certificate.GetCertHashString() = Site.Certificate.GetCertHashString()
+                End Function
         End If
         Return folder
     End Function

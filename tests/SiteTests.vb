@@ -23,6 +23,7 @@ Public Class SiteTests
         OnUiThread(Sub()
                        Dim window As frmMain = MainWindow()
                        Analyse(window, Link)
+                       Assert.Contains(New Uri("https://youtube.com/watch?v=aBcDeFgHiJ1"), SecureRequests)
                        Dim rows = window.videoInfo.Items.Cast(Of ListViewItem)().Select(Function(r) String.Join("|", r.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text)))
                        Assert.Equal({"MP4 360p H.264 Baseline 0.5 AAC 96k|http://youtube.com/videoplayback?id=aBcDeFgHiJ1&itag=18&signature=" & VideoSite.VideoSite.Signature("aBcDeFgHiJ1", "18") & "|Sample clip one.MP4|aBcDeFgHiJ1",
                                      "WebM 360p VP8 0.5 Vorbis 128k|http://youtube.com/videoplayback?id=aBcDeFgHiJ1&itag=43&signature=" & VideoSite.VideoSite.Signature("aBcDeFgHiJ1", "43") & "|Sample clip one.WebM|aBcDeFgHiJ1"}, rows)
