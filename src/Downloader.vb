@@ -108,7 +108,9 @@ Public Class Downloader
         End If
     End Sub
     Private Sub Downloader_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
-        e.Graphics.DrawRectangle(New Pen(Brushes.Silver, 2), 0, 0, Width, Height)
+        Using border As New Pen(Brushes.Silver, 2)
+            e.Graphics.DrawRectangle(border, 0, 0, Width, Height)
+        End Using
     End Sub
     Private Sub DownloadCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs)
         ' Get status

@@ -24,11 +24,12 @@ Public Class frmMain
         Dim str As String
         Try
             Dim wreq As System.Net.WebRequest = System.Net.WebRequest.Create(url)
-            Dim wresp As System.Net.HttpWebResponse = TryCast(wreq.GetResponse(), System.Net.HttpWebResponse)
-            Dim sr As New System.IO.StreamReader(wresp.GetResponseStream(), System.Text.Encoding.UTF8)
-            Dim content As String = sr.ReadToEnd()
-            wresp.Close()
-            str = content
+            Using wresp As System.Net.HttpWebResponse = TryCast(wreq.GetResponse(), System.Net.HttpWebResponse)
+                Dim sr As New System.IO.StreamReader(wresp.GetResponseStream(), System.Text.Encoding.UTF8)
+                Dim content As String = sr.ReadToEnd()
+                wresp.Close()
+                str = content
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message)
             str = ""
