@@ -77,10 +77,7 @@ Module Helpers
     Function SiteFolder() As String
         Dim folder As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "videos")
         If Site Is Nothing Then
-            Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-            probe.Start()
-            Dim port As Integer = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
-            probe.Stop()
+            Dim port As Integer = VideoSite.VideoSite.FreePort()
             Site = New VideoSite.VideoSite(folder, port)
             Net.WebRequest.DefaultWebProxy = New Net.WebProxy("localhost", port)
             ' Trusts the stand-in's certificate alone, as a user does with cert-sync.

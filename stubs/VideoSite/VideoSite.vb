@@ -17,10 +17,7 @@ Public Class VideoSite
     Public Sub New(folder As String, port As Integer)
         Me.Folder = folder
         ' The listener answers on a free port of its own; Relay hands it each connection to PORT.
-        Dim probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
-        probe.Start()
-        ListenerPort = CType(probe.LocalEndpoint, IPEndPoint).Port
-        probe.Stop()
+        ListenerPort = FreePort()
         ' The program asks for http://youtube.com/... through the proxy, so any host is taken.
         Listener.Prefixes.Add("http://*:" & ListenerPort & "/")
         Listener.Start()
@@ -29,6 +26,14 @@ Public Class VideoSite
         Front.Start()
         Front.BeginAcceptTcpClient(AddressOf Relay, Nothing)
     End Sub
+
+    ''' <summary>A loopback port that nothing listens on now.</summary>
+    Public Shared Function FreePort() As Integer
+        Dim probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        probe.Start()
+        FreePort = CType(probe.LocalEndpoint, IPEndPoint).Port
+        probe.Stop()
+    End Function
 
     ''' <summary>The certificate for youtube.com, made once with openssl beside this program.</summary>
     Shared Function MakeCertificate() As X509Certificate2
