@@ -1,9 +1,7 @@
 Imports System.IO
 Imports System.Net
 Imports System.Text
-Imports System.Runtime.InteropServices
 Imports System.Text.RegularExpressions
-Imports SystemProcess = System.Diagnostics.Process
 
 ''' <summary>
 ''' Main window. It turns a pasted video link into a list of formats and adds one download row per
