@@ -22,11 +22,10 @@ Public Class frmMain
         Dim str As String
         Try
             Dim wreq As System.Net.WebRequest = System.Net.WebRequest.Create(url)
-            Using wresp As System.Net.HttpWebResponse = TryCast(wreq.GetResponse(), System.Net.HttpWebResponse)
+            Using wresp As System.Net.WebResponse = wreq.GetResponse()
                 Dim sr As New System.IO.StreamReader(wresp.GetResponseStream(), System.Text.Encoding.UTF8)
-                Dim content As String = sr.ReadToEnd()
+                str = sr.ReadToEnd()
                 wresp.Close()
-                str = content
             End Using
         Catch ex As Exception
             MsgBox(ex.Message)
