@@ -183,11 +183,11 @@ Public Class frmMain
 
                 ' Sub-item order (1 link, 2 file name, 3 id) is read back by index when
                 ' downloading.
-                Dim aa As New ListViewItem(GetInfo(link))
-                aa.SubItems.Add(link)
-                aa.SubItems.Add(GetTitle(data) & GetExtension(link))
-                aa.SubItems.Add(videoID)
-                videoInfo.Items.Add(aa)
+                Dim item As New ListViewItem(GetInfo(link))
+                item.SubItems.Add(link)
+                item.SubItems.Add(GetTitle(data) & GetExtension(link))
+                item.SubItems.Add(videoID)
+                videoInfo.Items.Add(item)
 
             Next
 
@@ -278,7 +278,7 @@ Public Class frmMain
         End If
     End Sub
 
-    Private Sub NotifyIcon1_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles NotifyIcon1.MouseClick
+    Private Sub NotifyIcon1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles NotifyIcon1.MouseClick
         If e.Button = MouseButtons.Left Then ShowHide()
     End Sub
 
